@@ -59,7 +59,7 @@ Friend Class BricsCadBridge
                             CADArr = AppDefinitions.BcadSchlüsselNamen(AppDefinitions.BCadVersion).Split("|")
                             Start = False
                             MainForm.mnuPmenu.Close()
-                            AppDefinitions.Menü.BemAk = Messages.CAD(1).Replace("****", CADArr(0).ToString) & vbNewLine & Messages.CAD(3).Replace("****", CADArr(0).ToString)
+                            AppDefinitions.Menü.ActiveComment = Messages.CAD(1).Replace("****", CADArr(0).ToString) & vbNewLine & Messages.CAD(3).Replace("****", CADArr(0).ToString)
                             LanguageSelector.ToolTipAnzeigen(3)
                     End Select
                     Start = False

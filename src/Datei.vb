@@ -53,12 +53,9 @@ Public Class Datei
             ReDim AppDefinitions.Menü.Datei(Dlist.Length - 1)
 
             For i = 0 To Dlist.Length - 1
-                ' Takes the text between the last "\" and the last ".". Example: "C:\M\abc.mnu"
-                ' gives InStrRev 5 and 9, so Substring(5, 3) = "abc".
-                AppDefinitions.Menü.Datei(i).Namen = Dlist(i).ToString _
-                          .Substring(InStrRev(Dlist(i).ToString, "\"),
-                          InStrRev(Dlist(i).ToString, ".") - 1 -
-                          InStrRev(Dlist(i).ToString, "\"))
+                ' The file name without folder and extension, by the platform's path rules.
+                ' Example: "C:\M\abc.mnu" gives "abc".
+                AppDefinitions.Menü.Datei(i).Namen = IO.Path.GetFileNameWithoutExtension(Dlist(i).ToString)
 
                 ' The first file found becomes the stored menu only while no name is saved yet.
                 If Reg.Lesen("TaEm", "MENUNamen") = "" Then Reg.Schreiben("TaEm", "MENUNamen", AppDefinitions.Menü.Datei(i).Namen)
@@ -153,6 +150,7 @@ Public Class Datei
                 Select Case AppDefinitions.Menü.aktiv
                     Case -2 'Sonderfall: gespeicherte Datei aktivieren
                         Dim Nam As String = Reg.Lesen("TaEm", "MENUNamen")
+                        AppDefinitions.Menü.aktiv = 0           'gespeicherte Datei fehlt: erste
                         For i = 0 To AppDefinitions.Menü.Anzahl - 1
                             If AppDefinitions.Menü.Datei(i).Namen = Nam Then
                                 AppDefinitions.Menü.aktiv = i
