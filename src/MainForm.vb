@@ -63,7 +63,13 @@ Public Class MainForm
 
     Private Sub B_MouseMove(sender As Object, e As MouseEventArgs) Handles B.MouseMove
         FeldSuchen(e.X, e.Y)
-        If ToolTip.GetToolTip(B) <> AppDefinitions.Menü.ActiveComment Then ToolTip.SetToolTip(B, AppDefinitions.Menü.ActiveComment)
+        If AppDefinitions.Menü.ToolTipText = AppDefinitions.Menü.ActiveComment Then Exit Sub
+        AppDefinitions.Menü.ToolTipText = AppDefinitions.Menü.ActiveComment
+        If AppDefinitions.Menü.ToolTipText = "" Then
+            ToolTip.Hide(B)
+        Else
+            ToolTip.Show(AppDefinitions.Menü.ToolTipText, B, e.X + 16, e.Y + 16)
+        End If
     End Sub
 
     ''' <summary>

@@ -12,7 +12,7 @@ Module Reg
         If Wert IsNot Nothing Then Return Wert.ToString
 
         Dim Trenner As String = IO.Path.DirectorySeparatorChar
-        Dim Programm As String = My.Application.Info.DirectoryPath & Trenner
+        Dim Programm As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Trenner) & Trenner
         Dim Eigene As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "TablettEmulator18") & Trenner
         Select Case Bereich & "\" & Schlüssel
             Case "TaEm\PfadApp" : Return Programm
