@@ -38,7 +38,8 @@ Module LanguageSelector
     ''' Zeigt die aktuelle Bemerkung (Menü.ActiveComment) als Tooltip über dem Vorlagenbild.
     ''' </summary>
     Public Sub ToolTipAnzeigen(Sekunden As Double)
-        MainForm.ToolTip.Show(AppDefinitions.Menü.ActiveComment, MainForm.B, CInt(Sekunden * 1000))
+        Dim Punkt As Point = MainForm.B.PointToClient(Cursor.Position)
+        MainForm.ToolTip.Show(AppDefinitions.Menü.ActiveComment, MainForm.B, Punkt.X + 16, Punkt.Y + 16, CInt(Sekunden * 1000))
     End Sub
 
     ''' <summary>

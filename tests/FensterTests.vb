@@ -39,6 +39,14 @@ Public Class FensterTests
     End Sub
 
     <Fact>
+    Public Sub HilfeDateiStart_NimmtOfflineDieLokaleSeite()
+        Dim Seite As String = Reg.Lesen("Pfad", "Hilfe") & "aktivierungscodeformular.html"
+        Assert.True(IO.File.Exists(Seite))
+        ' Hier ist kein Browser installiert, daher meldet das Programm die Seite.
+        Assert.Equal({Messages.Fehler(21) & vbNewLine & Seite}, Meldungen(Sub() LanguageSelector.HilfeDateiStart("aktivierungscodeformular.html")))
+    End Sub
+
+    <Fact>
     Public Sub Popmenü_InformationenÖffnetDieLokalenNeuigkeiten()
         Hauptfenster()
         MainForm.mnuInformationen.PerformClick()
