@@ -65,7 +65,6 @@ Friend Class BricsCadBridge
                     Start = False
                     Exit Function
                 End Try
-                Start = True
         End Select
 
 
@@ -253,7 +252,7 @@ Friend Class BricsCadBridge
             fa = Mnu & PTE & ".cui"      ' Name MenüProfile
 
             ' BCadObj must already be set by Start or Starten, or this throws and the outer Catch
-            ' swallows it. The test looks for Grp followed by ";", which is why Grp is always
+            ' reports it. The test looks for Grp followed by ";", which is why Grp is always
             ' appended with a trailing ";"; TrimEnd avoids a doubled separator.
             If InStr(AppDefinitions.BCadObj.Preferences.Files.SupportPath, Grp & ";") = 0 Then
                 AppDefinitions.BCadObj.Preferences.Files.SupportPath = AppDefinitions.BCadObj.Preferences.Files.SupportPath.TrimEnd(";") & ";" & Grp & ";"
@@ -337,9 +336,10 @@ Friend Class BricsCadBridge
                 AppDefinitions.BCadObj.ActiveDocument.SendCommand(Hz)
 
                 MsgBox(Messages.CAD(9), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
+                MenüErstellen = True
 
-            Catch : End Try
-        Catch : End Try
+            Catch : MsgBox(Messages.Fehler(0), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0)) : End Try
+        Catch : MsgBox(Messages.Fehler(0), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0)) : End Try
 
     End Function
 

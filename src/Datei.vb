@@ -196,8 +196,11 @@ Public Class Datei
 
         If AppDefinitions.Menü.aktiv >= 0 Then
             If IO.File.Exists(AppDefinitions.Menü.Datei(AppDefinitions.Menü.aktiv).BildPfad) Then
-                ' Image.FromFile keeps the .wmf file open while the image is in use.
+                ' Image.FromFile keeps the .wmf file open while the image is in use, so the
+                ' previous image is disposed once the new one is shown.
+                Dim Vorher As Image = MainForm.B.Image
                 MainForm.B.Image = Image.FromFile(AppDefinitions.Menü.Datei(AppDefinitions.Menü.aktiv).BildPfad)
+                If Vorher IsNot Nothing Then Vorher.Dispose()
             Else
                 MsgBox(Messages.Fehler(19) & vbNewLine & AppDefinitions.Menü.Datei(AppDefinitions.Menü.aktiv).BildPfad, MsgBoxStyle.Information Or MsgBoxStyle.SystemModal, Messages.TE(0))
             End If

@@ -27,10 +27,13 @@ Public Class Informationen
         Next
         Dim toUpper As String = WebBrowser.DocumentText.ToUpper
         Dim Anfang = InStr(toUpper, "<INFO")
-        Dim Ende = InStr(toUpper.Substring(Anfang), ">")
-        Dim teilen As String() = toUpper.Substring(Anfang + 5, Ende - 6).Split(" "c)
-        Me.Width = teilen(0)
-        Me.Height = teilen(1)
+        ' Eine Seite ohne Größenmarke (z. B. eine Fehlerseite) behält die Fenstergröße.
+        If Anfang > 0 Then
+            Dim Ende = InStr(toUpper.Substring(Anfang), ">")
+            Dim teilen As String() = toUpper.Substring(Anfang + 5, Ende - 6).Split(" "c)
+            Me.Width = teilen(0)
+            Me.Height = teilen(1)
+        End If
         ' Positionieren
         Me.Top = Hoehe
         Me.Left = Breite - Me.Width

@@ -46,9 +46,9 @@ Namespace Global.BricscadApp
         End Sub
     End Class
 
-    ''' <summary>Eine offene Zeichnung.</summary>
+    ''' <summary>Die Zahl der offenen Zeichnungen, anfangs eine.</summary>
     Public Class AcadDocuments
-        Public ReadOnly Property Count As Integer = 1
+        Public Property Count As Integer = 1
     End Class
 
     Public Class AcadDocument

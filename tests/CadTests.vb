@@ -18,6 +18,10 @@ Public Class CadTests
         Dim Cad = CadStarten()
         Assert.Empty(Klick(5, 5))
         Assert.Equal({Esc & Esc & "LINE" & vbCr}, Cad.ActiveDocument.Befehle)
+        ' Ohne offene Zeichnung wird nichts gesendet.
+        Cad.Documents.Count = 0
+        Assert.Empty(Klick(5, 5))
+        Assert.Single(Cad.ActiveDocument.Befehle)
     End Sub
 
     <Fact>
