@@ -210,18 +210,18 @@ Friend Class BricsCadBridge
             ' Every "TE_PM" is removed and the rest is passed as arguments; Befehl is ByRef, so
             ' the caller sees the trimmed string.
             Befehl = Befehl.Replace("TE_PM", "")
-            Programm = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\ASK_PowerMenu\18\Pfad", "App", Nothing)
+            Programm = My.Computer.Registry.GetValue(AppDefinitions.AppKeyLOCAL & AppDefinitions.AppSubKeyPM & "Pfad", "App", Nothing)
             If Programm Is Nothing Then
                 MsgBox(Messages.CAD(12), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
                 Exit Sub
             End If
             ' The registry value must end with a backslash, because the file name is appended
             ' directly.
-            Programm &= "PmMechanical18.exe"
+            Programm &= AppDefinitions.PM_ProgrammNamen
             If File.Exists(Programm) Then
                 Shell(Chr(34) & Programm & Chr(34) & " " & Befehl, AppWinStyle.NormalFocus)
             Else
-                MsgBox("PmMechanical18.exe " & Messages.CAD(12), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
+                MsgBox(AppDefinitions.PM_ProgrammNamen & " " & Messages.CAD(12), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
             End If
         Catch
             MsgBox(Messages.Fehler(0) & ": " & Messages.CAD(11) & " " & Befehl, MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
