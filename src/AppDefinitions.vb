@@ -43,7 +43,7 @@ Module AppDefinitions   'Public Konstante
         Dim PointerX, PointerY As Short                        'Bildausmessung
         Dim CodeAk, ActiveComment As String                 'Aktuellen Code
         Dim ZeileAk, ActiveArea As String
-        Dim ForegroundX, ForegroundY As Single                     'Verkleinerungsfaktor
+        Dim VerkleinerungX, VerkleinerungY As Single             'Verkleinerungsfaktor
         Dim Tooltip As Short
         Dim BildmarkierungEin As Boolean
     End Structure
@@ -69,7 +69,7 @@ Module AppDefinitions   'Public Konstante
         ''' Read from fields 3 to 6 of the area's first line.
         ''' </summary>
         Dim Left, Right, Top, Bottom As Short                'Bereich
-        Dim Style, Layer As Short                          'Sprung, Zoom
+        Dim Sprung, Zoom As Short                          'Sprung, Zoom
         Dim Namen As String
         Dim Befehle() As MenuCommand
     End Structure

@@ -36,20 +36,20 @@ Public Class MainForm
     ''' <summary>
     ''' Sucht das Feld unter dem Bildpunkt X, Y und setzt Menü.CodeAk, ActiveComment und
     ''' ActiveArea; alle bleiben leer, wo kein Feld ist. Die Felder eines Bereichs sind Quadrate
-    ''' der Seite Style, zeilenweise von links oben gezählt.
+    ''' der Seite Sprung, zeilenweise von links oben gezählt.
     ''' </summary>
     Private Sub FeldSuchen(X As Integer, Y As Integer)
         With AppDefinitions.Menü
             .CodeAk = "" : .ActiveComment = "" : .ActiveArea = ""
             If .aktiv < 0 Then Exit Sub
             Dim Vorlage As MenuFile = .Datei(.aktiv)
-            .ForegroundX = B.Width / (Vorlage.KorrLi + Vorlage.BereichX + Vorlage.KorrRe)
-            .ForegroundY = B.Height / (Vorlage.KorrOb + Vorlage.BereichY + Vorlage.KorrUn)
-            .PointerX = Int(X / .ForegroundX) - Vorlage.KorrLi
-            .PointerY = Int(Y / .ForegroundY) - Vorlage.KorrOb
+            .VerkleinerungX = B.Width / (Vorlage.KorrLi + Vorlage.BereichX + Vorlage.KorrRe)
+            .VerkleinerungY = B.Height / (Vorlage.KorrOb + Vorlage.BereichY + Vorlage.KorrUn)
+            .PointerX = Int(X / .VerkleinerungX) - Vorlage.KorrLi
+            .PointerY = Int(Y / .VerkleinerungY) - Vorlage.KorrOb
             For Each Bereich As MenuArea In Vorlage.Bereich
                 If Bereich.Left <= .PointerX AndAlso .PointerX < Bereich.Right AndAlso Bereich.Top <= .PointerY AndAlso .PointerY < Bereich.Bottom Then
-                    Dim Nr As Integer = ((.PointerY - Bereich.Top) \ Bereich.Style) * ((Bereich.Right - Bereich.Left) \ Bereich.Style) + (.PointerX - Bereich.Left) \ Bereich.Style
+                    Dim Nr As Integer = ((.PointerY - Bereich.Top) \ Bereich.Sprung) * ((Bereich.Right - Bereich.Left) \ Bereich.Sprung) + (.PointerX - Bereich.Left) \ Bereich.Sprung
                     If Nr < Bereich.Befehle.Length Then
                         .CodeAk = Bereich.Befehle(Nr).Code
                         .ActiveComment = Bereich.Befehle(Nr).Comment
