@@ -56,7 +56,6 @@ Friend Class BricsCadBridge
                         ' and shows the start hint with the product name.
                         Case 5
                         Case Else
-                            CADArr = AppDefinitions.BcadSchlüsselNamen(AppDefinitions.BCadVersion).Split("|")
                             Start = False
                             MainForm.mnuPmenu.Close()
                             AppDefinitions.Menü.ActiveComment = Messages.CAD(1).Replace("****", CADArr(0).ToString) & vbNewLine & Messages.CAD(3).Replace("****", CADArr(0).ToString)
@@ -229,33 +228,33 @@ Friend Class BricsCadBridge
     End Sub
 
     Public Shared Function MenüErstellen() As Boolean
-        Dim Menuinhalt, PTE, PMD As String
-        Dim map, Mnu, ea, fa As String
-        Dim Grp, GrpE, Trenn As String
-        Dim Aak, Hz As String
-        Dim H2, H3 As String
+        Dim Menuinhalt, MenüName, StartMakro As String
+        Dim MnrDatei, MenüPfad, MnuDatei, CuiDatei As String
+        Dim ProgrammPfad, ButtonAnfang, Trenn As String
+        Dim MnsDatei, Einfügen As String
+        Dim Entladen, Laden As String
 
         Try
-            PTE = "TablettEmulator"   ' Dateiname Menü
+            MenüName = "TablettEmulator"   ' Dateiname Menü
 
-            PMD = "]^C^C^P(startapp" & Chr(34) & My.Application.Info.AssemblyName & ".exe" & Chr(34) & ")(princ) ^P" & vbNewLine
+            StartMakro = "]^C^C^P(startapp" & Chr(34) & My.Application.Info.AssemblyName & ".exe" & Chr(34) & ")(princ) ^P" & vbNewLine
 
-            GrpE = "[_Button(" & Chr(34)
+            ButtonAnfang = "[_Button(" & Chr(34)
             Trenn = Chr(34) & ", " & Chr(34)
 
-            Grp = Reg.Lesen("TaEm", "PfadApp")    ' Pfad Ordner Programm
-            Mnu = Reg.Lesen("TaEm", "PfadMnu")    ' Pfad Menüdatei 
+            ProgrammPfad = Reg.Lesen("TaEm", "PfadApp")    ' Pfad Ordner Programm
+            MenüPfad = Reg.Lesen("TaEm", "PfadMnu")    ' Pfad Menüdatei 
 
-            map = Mnu & PTE & ".mnr"    ' Mappe
-            Aak = Mnu & PTE & ".mns"    ' Akronimen
-            ea = Mnu & PTE & ".mnu"     ' Pfad Klasse 
-            fa = Mnu & PTE & ".cui"      ' Name MenüProfile
+            MnrDatei = MenüPfad & MenüName & ".mnr"
+            MnsDatei = MenüPfad & MenüName & ".mns"
+            MnuDatei = MenüPfad & MenüName & ".mnu"
+            CuiDatei = MenüPfad & MenüName & ".cui"
 
             ' BCadObj must already be set by Start or Starten, or this throws and the outer Catch
-            ' reports it. The test looks for Grp followed by ";", which is why Grp is always
-            ' appended with a trailing ";"; TrimEnd avoids a doubled separator.
-            If InStr(AppDefinitions.BCadObj.Preferences.Files.SupportPath, Grp & ";") = 0 Then
-                AppDefinitions.BCadObj.Preferences.Files.SupportPath = AppDefinitions.BCadObj.Preferences.Files.SupportPath.TrimEnd(";") & ";" & Grp & ";"
+            ' reports it. The test looks for ProgrammPfad followed by ";", which is why ProgrammPfad
+            ' is always appended with a trailing ";"; TrimEnd avoids a doubled separator.
+            If InStr(AppDefinitions.BCadObj.Preferences.Files.SupportPath, ProgrammPfad & ";") = 0 Then
+                AppDefinitions.BCadObj.Preferences.Files.SupportPath = AppDefinitions.BCadObj.Preferences.Files.SupportPath.TrimEnd(";") & ";" & ProgrammPfad & ";"
             End If
 
             Menuinhalt = "//  " & AppDefinitions.Produktnamen & "  SP" & AppDefinitions.SprachNr.ToString & vbNewLine
@@ -276,7 +275,7 @@ Friend Class BricsCadBridge
 
             Menuinhalt &= "***POP1" & vbNewLine
             Menuinhalt &= "[" & Messages.CAD(4) & "]" & vbNewLine                                     ' Titel Popup Menü
-            Menuinhalt &= "ID_ASK_TS     [" & Messages.CAD(5) & PMD & vbNewLine
+            Menuinhalt &= "ID_ASK_TS     [" & Messages.CAD(5) & StartMakro & vbNewLine
             Menuinhalt &= "ID_ASK_L1     [--]" & vbNewLine
             Menuinhalt &= "ID_ASK_TBE    [" & Messages.CAD(16) & "]^C^C^P(command" & Chr(34) & "_toolbar" & Chr(34) & Chr(34) & "Tablett-Emulator.TB1" & Chr(34) & Chr(34) & "_show" & Chr(34) & ")(princ) ^P" & vbNewLine
             Menuinhalt &= "ID_ASK_L2     [--]" & vbNewLine
@@ -289,12 +288,12 @@ Friend Class BricsCadBridge
             Menuinhalt &= "***TOOLBARS" & vbNewLine
             Menuinhalt &= "**TB1" & vbNewLine
             Menuinhalt &= "ID_ASK_T      [_Toolbar(" & Chr(34) & Messages.CAD(4) & Chr(34) & ", _Floating, _Show, 0, 0, 1)]" & vbNewLine
-            Menuinhalt &= "ID_ASK_TS     " & GrpE & Messages.CAD(5) & Trenn & "ASKTE_TE.BMP" & Trenn & "ASKTE_TE_G.BMP" & PMD & vbNewLine
+            Menuinhalt &= "ID_ASK_TS     " & ButtonAnfang & Messages.CAD(5) & Trenn & "ASKTE_TE.BMP" & Trenn & "ASKTE_TE_G.BMP" & StartMakro & vbNewLine
             Menuinhalt &= "ID_ASK_L1     [--]" & vbNewLine
-            Menuinhalt &= "ID_ASK_HP     " & GrpE & Messages.CAD(20) & Trenn & "ASK_TE_HP.bmp" & Trenn & "ASK_TE_HP_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example" & Chr(34) & ")(princ) ^P" & vbNewLine
-            Menuinhalt &= "ID_ASK_HB     " & GrpE & Messages.CAD(21) & Trenn & "ASK_TE_HB.bmp" & Trenn & "ASK_TE_HP_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Info/TE17/D/beschreibung.htm" & Chr(34) & ")(princ) ^P" & vbNewLine
-            Menuinhalt &= "ID_ASK_HD1    " & GrpE & Messages.CAD(22) & "-32 Bit" & Trenn & "ASK_TE_HD.bmp" & Trenn & "ASK_TE_HD_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Download/TablettEmulator18_32.exe" & Chr(34) & ")(princ) ^P" & vbNewLine
-            Menuinhalt &= "ID_ASK_HD2    " & GrpE & Messages.CAD(22) & "-64 Bit" & Trenn & "ASK_TE_HD.bmp" & Trenn & "ASK_TE_HD_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Download/TablettEmulator18_64.exe" & Chr(34) & ")(princ) ^P" & vbNewLine
+            Menuinhalt &= "ID_ASK_HP     " & ButtonAnfang & Messages.CAD(20) & Trenn & "ASK_TE_HP.bmp" & Trenn & "ASK_TE_HP_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example" & Chr(34) & ")(princ) ^P" & vbNewLine
+            Menuinhalt &= "ID_ASK_HB     " & ButtonAnfang & Messages.CAD(21) & Trenn & "ASK_TE_HB.bmp" & Trenn & "ASK_TE_HP_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Info/TE17/D/beschreibung.htm" & Chr(34) & ")(princ) ^P" & vbNewLine
+            Menuinhalt &= "ID_ASK_HD1    " & ButtonAnfang & Messages.CAD(22) & "-32 Bit" & Trenn & "ASK_TE_HD.bmp" & Trenn & "ASK_TE_HD_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Download/TablettEmulator18_32.exe" & Chr(34) & ")(princ) ^P" & vbNewLine
+            Menuinhalt &= "ID_ASK_HD2    " & ButtonAnfang & Messages.CAD(22) & "-64 Bit" & Trenn & "ASK_TE_HD.bmp" & Trenn & "ASK_TE_HD_G.bmp)]^C^C^P(command" & Chr(34) & "browser" & Chr(34) & Chr(34) & "http://www.cad-service.example/Download/TablettEmulator18_64.exe" & Chr(34) & ")(princ) ^P" & vbNewLine
 
             ' Help strings are matched to menu and toolbar items by their ID_ASK_ names, so IDs
             ' must agree across all three sections.
@@ -308,32 +307,32 @@ Friend Class BricsCadBridge
 
 
             ' Löschen gleichlautender Dateien 
-            Try : File.Delete(map) : Catch : End Try
-            Try : File.Delete(Aak) : Catch : End Try
-            Try : File.Delete(ea) : Catch : End Try
+            Try : File.Delete(MnrDatei) : Catch : End Try
+            Try : File.Delete(MnsDatei) : Catch : End Try
+            Try : File.Delete(MnuDatei) : Catch : End Try
 
             Try
-                If File.Exists(fa) Then File.Delete(fa)
+                If File.Exists(CuiDatei) Then File.Delete(CuiDatei)
 
 
                 ' Append mode adds to an existing file, so the Delete calls above are what keep
                 ' repeated runs from stacking copies of the menu.
-                FileOpen(1, Aak, OpenMode.Append)       ' Lesen und Add von Daten (Append) Datei eröffnen 
+                FileOpen(1, MnsDatei, OpenMode.Append)       ' Lesen und Add von Daten (Append) Datei eröffnen 
                 Print(1, Menuinhalt)                    ' Daten schreiben
                 FileClose(1)                            ' Aktuelle Datei schließen
 
                 ' Menü Laden
-                Dim x As String = Replace(Aak, "\", "/")
-                H2 = "(command" & Chr(34) & "_MENUUNLOAD" & Chr(34) & Chr(34) & "Tablett-Emulator" & Chr(34) & ") "
-                H3 = "(command" & Chr(34) & "_MENULOAD" & Chr(34) & Chr(34) & x & Chr(34) & ") "
-                Hz = "(menucmd" & Chr(34) & "P1=+" & "Tablett-Emulator" & ".pop1" & Chr(34) & ") "
+                Dim MnsPfad As String = Replace(MnsDatei, "\", "/")
+                Entladen = "(command" & Chr(34) & "_MENUUNLOAD" & Chr(34) & Chr(34) & "Tablett-Emulator" & Chr(34) & ") "
+                Laden = "(command" & Chr(34) & "_MENULOAD" & Chr(34) & Chr(34) & MnsPfad & Chr(34) & ") "
+                Einfügen = "(menucmd" & Chr(34) & "P1=+" & "Tablett-Emulator" & ".pop1" & Chr(34) & ") "
 
 
                 ' Unloading before loading makes the group come from the freshly written file;
                 ' "P1=+" then inserts pop1 at the first position of the menu bar.
-                AppDefinitions.BCadObj.ActiveDocument.SendCommand(H2)
-                AppDefinitions.BCadObj.ActiveDocument.SendCommand(H3)
-                AppDefinitions.BCadObj.ActiveDocument.SendCommand(Hz)
+                AppDefinitions.BCadObj.ActiveDocument.SendCommand(Entladen)
+                AppDefinitions.BCadObj.ActiveDocument.SendCommand(Laden)
+                AppDefinitions.BCadObj.ActiveDocument.SendCommand(Einfügen)
 
                 MsgBox(Messages.CAD(9), MsgBoxStyle.Information + MsgBoxStyle.SystemModal, Messages.TE(0))
                 MenüErstellen = True
