@@ -41,7 +41,7 @@ Public Class Datei
     ''' </summary>
     Public Shared Sub DatenEinlesen()
         Dim i, j, k As Short, AList, CList, DList As Array
-        Dim PfadI As String = "", DateiInhaltM3 As String = ""
+        Dim PfadI As String = "", DateiInhaltBereich As String = ""
         Dim DateiInhaltZeile As String = ""
 
         Try
@@ -103,7 +103,7 @@ Public Class Datei
                     'Item 1 ...: Code<Tab>Bemerkung
                     CList = AList(j + 2).split(vbNewLine)
                     DList = CList(0).split(";")
-                    DateiInhaltM3 = CList(0)
+                    DateiInhaltBereich = CList(0)
                     AppDefinitions.Menü.Datei(i).Bereich(j).Namen = LanguageSelector.SpracheWählen(DList(0))
                     AppDefinitions.Menü.Datei(i).Bereich(j).Sprung = DList(1)
                     AppDefinitions.Menü.Datei(i).Bereich(j).Zoom = DList(2)
@@ -173,13 +173,13 @@ Public Class Datei
 
 
         Catch ex As Exception
-            MsgBox(Messages.Fehler(0) & vbNewLine & PfadI & vbNewLine & DateiInhaltM3 & vbNewLine & DateiInhaltZeile)
+            MsgBox(Messages.Fehler(0) & vbNewLine & PfadI & vbNewLine & DateiInhaltBereich & vbNewLine & DateiInhaltZeile)
         End Try
 
     End Sub
 
     Public Shared Sub GewähltesMenuAnzeigen()
-        Dim div As Boolean = MainForm.aktuall
+        Dim aktuallVorher As Boolean = MainForm.aktuall
         ' Held False while the menu is switched, then restored to its previous value.
         MainForm.aktuall = False
         ' Stays -1 when no template matches the stored name.
@@ -209,7 +209,7 @@ Public Class Datei
             ' Clears the stored name, so the next load selects the first template found.
             Reg.Schreiben("TaEm", "MENUNamen", "")
         End If
-        MainForm.aktuall = div
+        MainForm.aktuall = aktuallVorher
     End Sub
 
 End Class

@@ -37,7 +37,7 @@ Public Class Informationen
         ' Positionieren
         Me.Top = Hoehe
         Me.Left = Breite - Me.Width
-        ' Sohn top
+        ' Ziel oben
         Me.Tag = Hoehe - Me.Height
         ' jetzt noch anzeigen
         Me.Visible = True

@@ -12,7 +12,6 @@ Public Class eMailAnzeige
     Private Sub eMailAnzeige_Load(sender As Object, e As EventArgs) Handles Me.Load
         ToolStrip.Cursor = Cursors.Hand
         Dim eMail = "info@vendor.example"
-        Dim eMAddress As New MailAddress(eMail)
         Dim Umbruch As String = "<br/>"
         Dim Trenner As String = New String(ChrW(160), 18)
         Art = Reg.Lesen("TaEm", "Anzeige")
@@ -98,7 +97,7 @@ Public Class eMailAnzeige
 
     Private Sub eMailsenden_Click(sender As Object, e As EventArgs) Handles eMailsenden.Click
         Try
-            Dim eMailEmpfaenger As String = ".de"
+            Dim Domänenendung As String = ".de"
             Dim eMailAbsender As String
             Dim Betreff As String = ""
             Dim ServerSmtp As String
@@ -116,7 +115,7 @@ Public Class eMailAnzeige
             eMailAbsender = "PROG_REG@vendor.example"
 
 
-            ServerSmtp = "smtp.strato" & eMailEmpfaenger
+            ServerSmtp = "smtp.strato" & Domänenendung
             PasswortMail = "<SMTP_PASSWORD>"
             ' bekommen wir via reg
             Dim eMailKunde As String = Reg.AskLesen("REG", "eMail")
